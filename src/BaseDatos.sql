@@ -226,6 +226,7 @@ BEGIN
         AND (AC.tipo_ingreso IN (1, 8) OR (@cambioInterno = 1 AND AC.tipo_ingreso = 2) OR (@cambioJALVIVIO = 1 AND AC.tipo_ingreso = 3))
         AND AC.clave_grado IN ('L', 'T')
         AND (@carrera IS NULL OR AXP.clave_carrera = @carrera)
+        AND EXISTS (SELECT 1 FROM Grupos WHERE clave_ciclo_escolar = @ciclo AND periodo = @periodo)
     UNION ALL
     SELECT '-1', NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL
     WHERE NOT EXISTS (SELECT 1 FROM Grupos WHERE clave_ciclo_escolar = @ciclo AND periodo = @periodo);
