@@ -51,7 +51,7 @@ Public Class Motor
     ''' <summary>Ejecuta un procedimiento guardado, con los valores por omisión de los parámetros que no llegan.</summary>
     Public Function EjecutarProcedimiento(nombre As String, parametros As Dictionary(Of String, Object)) As List(Of Resultado)
         Dim texto As Object = EjecutarLote("SELECT texto FROM __procedimientos WHERE nombre = @nombre",
-                                           New Dictionary(Of String, Object) From {{"@nombre", nombre.Trim("["c, "]"c).Replace("dbo.", "")}})(0).Filas.FirstOrDefault()
+                                           New Dictionary(Of String, Object) From {{"@nombre", nombre}})(0).Filas.FirstOrDefault()
         If texto Is Nothing Then
             Throw New InvalidOperationException($"Could not find stored procedure '{nombre}'.")
         End If
@@ -207,7 +207,7 @@ Public Class Motor
             Return New Columna With {.Tipo = INTN, .Longitud = If(t.Contains("BIG"), 8, If(t.Contains("SMALL"), 2, If(t.Contains("TINY"), 1, 4)))}
         ElseIf t.Contains("BIT") Then
             Return New Columna With {.Tipo = BITN, .Longitud = 1}
-        ElseIf t <> "" AndAlso Regex.IsMatch(t, "FLOA|REAL|DOUB|DEC|NUM") Then
+        ElseIf Regex.IsMatch(t, "FLOA|REAL|DOUB|DEC|NUM") Then
             Return New Columna With {.Tipo = FLTN, .Longitud = 8}
         ElseIf valores.Count > 0 AndAlso valores.All(Function(v) TypeOf v Is Long) Then
             Return New Columna With {.Tipo = INTN, .Longitud = If(valores.All(Function(v) CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue), 4, 8)}

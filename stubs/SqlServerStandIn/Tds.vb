@@ -96,10 +96,11 @@ Public Class Sesion
 
     Private Sub Prelogin(s As BinaryWriter)
         ' Opciones: versión, cifrado (2 = no soportado), instancia, MARS; después sus datos
+        Dim fichas As Byte() = {0, 1, 2, 4}
         Dim opciones As Byte()() = {New Byte() {12, 0, 7, 208, 0, 0}, New Byte() {2}, New Byte() {0}, New Byte() {0}}
         Dim posicion As Integer = opciones.Length * 5 + 1
         For i = 0 To opciones.Length - 1
-            s.Write(New Byte() {CByte(If(i = 3, 4, i)), 0, CByte(posicion), 0, CByte(opciones(i).Length)})
+            s.Write(New Byte() {fichas(i), 0, CByte(posicion), 0, CByte(opciones(i).Length)})
             posicion += opciones(i).Length
         Next
         s.Write(CByte(&HFF))
