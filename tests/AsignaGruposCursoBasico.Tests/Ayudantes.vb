@@ -163,6 +163,12 @@ Public Module Escenario
             ToDictionary(Function(i) i.ImageKey, Function(i) i.SubItems(1).Text)
     End Function
 
+    ''' <summary>A click on a cell of the packages grid, as the grid's CellClick delivers it.</summary>
+    Public Sub ClicCelda(forma As FGeneraPaquetes, columna As String, fila As Integer)
+        GetType(FGeneraPaquetes).GetMethod("DGVPaquetes_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(forma, {forma.DGVPaquetes, New DataGridViewCellEventArgs(forma.DGVPaquetes.Columns(columna).Index, fila)})
+    End Sub
+
     Public Function PaquetesGuardados(servidor As Servidor) As Dictionary(Of String, Integer)
         Return servidor.Consultar("SELECT clave_unica, no_paquete FROM AlumnosCarreras").Rows.Cast(Of DataRow)().
             ToDictionary(Function(r) CStr(r(0)), Function(r) CInt(r(1)))

@@ -80,8 +80,7 @@ Public Class ReglasTests
                                                             CType(f, FDatosPaquete).tbxCapacidad.Text = "5"
                                                             CType(f, FDatosPaquete).btnAceptar.PerformClick()
                                                         End Sub
-            GetType(FGeneraPaquetes).GetMethod("DGVPaquetes_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                Invoke(forma, {forma.DGVPaquetes, New DataGridViewCellEventArgs(forma.DGVPaquetes.Columns("editar").Index, 0)})
+            ClicCelda(forma, "editar", 0)
             Assert.Equal("8", forma.tbxActualAl.Text)
         End Using
     End Sub

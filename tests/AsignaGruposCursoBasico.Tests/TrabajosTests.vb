@@ -136,14 +136,12 @@ Public Class TrabajosTests
                     d.tbxCapacidad.Text = capacidad
                     d.btnAceptar.PerformClick()
                 End Sub
-            Dim clic = Sub(columna As String, fila As Integer) GetType(FGeneraPaquetes).GetMethod("DGVPaquetes_CellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                Invoke(forma, {forma.DGVPaquetes, New DataGridViewCellEventArgs(forma.DGVPaquetes.Columns(columna).Index, fila)})
 
             datos("3", "1")
             forma.btnAgregarP.PerformClick()
             datos("4", "3")
-            clic("editar", 0)
-            clic("eliminar", 1)
+            ClicCelda(forma, "editar", 0)
+            ClicCelda(forma, "eliminar", 1)
             Assert.Equal("4", forma.tbxActualAl.Text)
             Assert.Equal(Color.White, forma.tbxActualAl.BackColor)
 
