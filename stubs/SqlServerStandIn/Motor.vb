@@ -20,6 +20,8 @@ Public Class Motor
     Public Const INTN As Byte = &H26, BITN As Byte = &H68, FLTN As Byte = &H6D, VARCHAR As Byte = &HA7, NVARCHAR As Byte = &HE7
 
     Private ReadOnly cnx As SqliteConnection
+    ' Hay una transacción abierta por una sesión; la carga masiva entra en ella
+    Private enTransaccion As Boolean
 
     Public Sub New(archivo As String)
         cnx = New SqliteConnection("Data Source=" & archivo)
@@ -78,7 +80,7 @@ Public Class Motor
     ''' <summary>Inserta las filas de una carga masiva (insert bulk) en la tabla.</summary>
     Public Function InsertarFilas(tabla As String, columnas As List(Of Columna), filas As List(Of Object())) As Integer
         SyncLock cnx
-            Using transaccion = cnx.BeginTransaction(), cmd = cnx.CreateCommand()
+            Using transaccion = If(enTransaccion, Nothing, cnx.BeginTransaction()), cmd = cnx.CreateCommand()
                 cmd.CommandText = $"INSERT INTO [{tabla}] ({String.Join(", ", columnas.Select(Function(c) $"[{c.Nombre}]"))}) VALUES ({String.Join(", ", columnas.Select(Function(c, i) $"@p{i}"))})"
                 For Each fila In filas
                     cmd.Parameters.Clear()
@@ -87,11 +89,19 @@ Public Class Motor
                     Next
                     cmd.ExecuteNonQuery()
                 Next
-                transaccion.Commit()
+                transaccion?.Commit()
             End Using
             Return filas.Count
         End SyncLock
     End Function
+
+    ''' <summary>BEGIN, COMMIT o ROLLBACK de la transacción que abre una sesión.</summary>
+    Public Sub Transaccion(orden As String)
+        SyncLock cnx
+            EjecutarLote(orden, Nothing)
+            enTransaccion = orden = "BEGIN"
+        End SyncLock
+    End Sub
 
     Private Shared Function ProcedimientoTexto(sql As String) As Match
         Return Regex.Match(sql, "^\s*CREATE\s+PROC(?:EDURE)?\s+(?:\[?dbo\]?\.)?\[?(\w+)\]?(.*?)\bAS\b(.*)$", RegexOptions.Singleline Or RegexOptions.IgnoreCase)

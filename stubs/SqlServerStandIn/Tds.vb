@@ -16,6 +16,8 @@ Public Class Sesion
     Private ReadOnly motor As Motor
     ' Tabla del último "insert bulk", que recibe la siguiente carga masiva
     Private tablaMasiva As String
+    ' Transacción de TransactionScope que la sesión no ha confirmado ni revertido
+    Private transaccionAbierta As Boolean
 
     Public Sub New(cliente As TcpClient, motor As Motor)
         Me.cliente = cliente
@@ -37,6 +39,7 @@ Public Class Sesion
                     Case &H1 : Lote(datos, salida)
                     Case &H3 : Rpc(datos, salida)
                     Case &H7 : CargaMasiva(datos, salida)
+                    Case &HE : Transaccion(datos, salida)
                     Case &H6 : Fin(salida, DONE, ATENCION, 0)
                     Case Else : Fin(salida, DONE, 0, 0)
                 End Select
@@ -44,6 +47,8 @@ Public Class Sesion
             Loop
         Catch ex As IOException
         Finally
+            ' Como en SQL Server, una conexión perdida revierte su transacción
+            If transaccionAbierta Then motor.Transaccion("ROLLBACK")
             cliente.Close()
         End Try
     End Sub
@@ -186,6 +191,26 @@ Public Class Sesion
 
         Try
             Fin(s, DONE, CUENTA, motor.InsertarFilas(tablaMasiva, columnas, filas))
+        Catch ex As Exception
+            ErrorSql(s, ex.Message)
+        End Try
+    End Sub
+
+    ' Petición del administrador de transacciones: 5 inicia, 7 confirma y 8 revierte; responde con el
+    ' ENVCHANGE (8, 9 o 10) que lleva el descriptor de la transacción
+    Private Sub Transaccion(datos As Byte(), s As BinaryWriter)
+        Dim peticion As Integer = BitConverter.ToUInt16(datos, BitConverter.ToInt32(datos, 0))
+        Dim descriptor As Byte() = BitConverter.GetBytes(1L)
+        Try
+            motor.Transaccion(If(peticion = 5, "BEGIN", If(peticion = 7, "COMMIT", "ROLLBACK")))
+            transaccionAbierta = peticion = 5
+            s.Write(CByte(&HE3)) : s.Write(CShort(11)) : s.Write(CByte(If(peticion = 5, 8, peticion + 2)))
+            If peticion = 5 Then
+                s.Write(CByte(8)) : s.Write(descriptor) : s.Write(CByte(0))
+            Else
+                s.Write(CByte(0)) : s.Write(CByte(8)) : s.Write(descriptor)
+            End If
+            Fin(s, DONE, 0, 0)
         Catch ex As Exception
             ErrorSql(s, ex.Message)
         End Try
