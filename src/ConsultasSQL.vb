@@ -12,13 +12,14 @@ Module ConsultasSQL
     ''' </summary>
     Friend Sub ConsultaDatos(ByRef consulta As DataTable, txt_consulta As String)
 
-        Dim cnx As SqlConnection = New SqlConnection(sqlConexion)
-        Dim cmd As SqlCommand = New SqlCommand(txt_consulta, cnx)
-        cnx.Open()
-        Dim MyAD As SqlDataAdapter = New SqlDataAdapter(cmd)
-        MyAD.Fill(consulta)
-        cnx.Close()
-        MyAD.Dispose()
+        Using cnx As SqlConnection = New SqlConnection(sqlConexion)
+            Dim cmd As SqlCommand = New SqlCommand(txt_consulta, cnx)
+            cnx.Open()
+            Dim MyAD As SqlDataAdapter = New SqlDataAdapter(cmd)
+            MyAD.Fill(consulta)
+            cnx.Close()
+            MyAD.Dispose()
+        End Using
 
     End Sub
 
@@ -29,14 +30,15 @@ Module ConsultasSQL
     ''' </summary>
     Friend Sub ConsultaDatos(ByRef consulta As DataTable, txt_consulta As String, ParamArray parametros As SqlParameter())
 
-        Dim cnx As SqlConnection = New SqlConnection(sqlConexion)
-        Dim cmd As SqlCommand = New SqlCommand(txt_consulta, cnx)
-        cmd.Parameters.AddRange(parametros)
-        cnx.Open()
-        Dim MyAD As SqlDataAdapter = New SqlDataAdapter(cmd)
-        MyAD.Fill(consulta)
-        cnx.Close()
-        MyAD.Dispose()
+        Using cnx As SqlConnection = New SqlConnection(sqlConexion)
+            Dim cmd As SqlCommand = New SqlCommand(txt_consulta, cnx)
+            cmd.Parameters.AddRange(parametros)
+            cnx.Open()
+            Dim MyAD As SqlDataAdapter = New SqlDataAdapter(cmd)
+            MyAD.Fill(consulta)
+            cnx.Close()
+            MyAD.Dispose()
+        End Using
 
     End Sub
 

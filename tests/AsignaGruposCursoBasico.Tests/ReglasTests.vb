@@ -115,7 +115,11 @@ Public Class ReglasTests
     <Fact>
     Public Sub ConsultasSQL_LosErroresLleganAlLlamador()
         Using servidor As New Servidor()
+            ' With a pool of one connection, a failed query must still give its connection back
+            ConsultasSQL.sqlConexion = servidor.Cadena & ";Max Pool Size=1;Connect Timeout=3"
             Assert.Throws(Of SqlException)(Sub() servidor.Consultar("SELECT * FROM TablaInexistente"))
+            Assert.Throws(Of SqlException)(Sub() ConsultasSQL.ConsultaDatos(New DataTable(), "SELECT * FROM TablaInexistente WHERE a = @a", New SqlParameter("@a", 1)))
+            Assert.Equal(0, servidor.Consultar("SELECT * FROM Carreras").Rows.Count)
             Dim tabla As New DataTable()
             tabla.Columns.Add("a", GetType(Integer))
             tabla.Rows.Add(1)
