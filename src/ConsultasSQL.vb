@@ -57,9 +57,10 @@ Module ConsultasSQL
     ''' <summary>
     ''' Returns False for Nothing, for an empty table, or when the copy throws, and True only after
     ''' WriteToServer finishes. With no ColumnMappings, columns are matched by ordinal, so DT's
-    ''' column order must match the destination table.
+    ''' column order must match the destination table. antesDeCopiar runs in the copy's
+    ''' transaction, so what it changes is rolled back when the copy fails.
     ''' </summary>
-    Friend Function CopiarDTSQL(DT As System.Data.DataTable, nombreTablaDestino As String) As Boolean
+    Friend Function CopiarDTSQL(DT As System.Data.DataTable, nombreTablaDestino As String, Optional antesDeCopiar As Action(Of SqlTransaction) = Nothing) As Boolean
         If DT IsNot Nothing AndAlso DT.Rows.Count > 0 Then
             Try
                 Using cnx As SqlConnection = New SqlConnection(sqlConexion)
@@ -68,12 +69,14 @@ Module ConsultasSQL
                     ' during the bulk insert.
                     Dim copyOptions As SqlBulkCopyOptions = SqlBulkCopyOptions.CheckConstraints
 
-                    Using sqlB As SqlBulkCopy = New SqlBulkCopy(cnx, copyOptions, Nothing)
+                    Using transaccion As SqlTransaction = cnx.BeginTransaction(), sqlB As SqlBulkCopy = New SqlBulkCopy(cnx, copyOptions, transaccion)
+                        antesDeCopiar?.Invoke(transaccion)
                         sqlB.DestinationTableName = nombreTablaDestino
                         ' BulkCopyTimeout is in seconds, so this allows 10000 seconds.
                         sqlB.BulkCopyTimeout = 10000
                         sqlB.WriteToServer(DT)
                         sqlB.Close()
+                        transaccion.Commit()
                     End Using
 
                     cnx.Close()
@@ -260,11 +263,13 @@ Module ConsultasSQL
         Return dataTable
     End Function
 
-    Friend Sub EliminarPaquetesCarreras(carrera As String, nivel As Short)
-        Dim dataTable As DataTable = New DataTable()
-        ' Removes every package row for the program at that level.
+    Friend Sub EliminarPaquetesCarreras(carrera As String, nivel As Short, transaccion As SqlTransaction)
+        ' Removes every package row for the program at that level, in the caller's transaction.
         Dim query As String = String.Format("DELETE FROM AlumnosPaqueteCarrera WHERE clave_carrera = @carrera AND nivel = '{0}'", nivel)
-        ConsultaDatos(dataTable, query, CrearParametro("@carrera", carrera))
+        Using cmd As SqlCommand = New SqlCommand(query, transaccion.Connection, transaccion)
+            cmd.Parameters.Add(CrearParametro("@carrera", carrera))
+            cmd.ExecuteNonQuery()
+        End Using
     End Sub
 
     Friend Sub EliminaAlumnosxPaquetesTE(ciclo As String, periodo As String)

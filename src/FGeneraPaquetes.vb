@@ -203,10 +203,9 @@ Public Class FGeneraPaquetes
         Try
             If Not ConfirmarGuardado() Then Return
             DTPaquetes = GenerarTablaGuardado()
-            ' Stored packages for this career and level are deleted before the bulk copy, so the
-            ' saved set replaces them rather than adding to them.
-            Call EliminarPaquetesCarreras(carrera.Clave, nivel)
-            If CopiarDTSQL(DTPaquetes, "AlumnosPaqueteCarrera") Then
+            ' Stored packages for this career and level are deleted in the bulk copy's transaction,
+            ' so the saved set replaces them, and they stay when the copy fails.
+            If CopiarDTSQL(DTPaquetes, "AlumnosPaqueteCarrera", Sub(transaccion) EliminarPaquetesCarreras(carrera.Clave, nivel, transaccion)) Then
                 MensajeInformacion("Los paquetes fueron guardados correctamente.", "PAQUETES GUARDADOS")
                 PantallaModoCargar()
             Else

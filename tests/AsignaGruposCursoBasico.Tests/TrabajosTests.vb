@@ -149,6 +149,21 @@ Public Class TrabajosTests
             Assert.Equal("PAQUETES GUARDADOS: Los paquetes fueron guardados correctamente.", dialogos.Mensajes.Last())
             Dim guardados = servidor.Consultar("SELECT clave_carrera, nivel, clave_paquete, Total_Alumnos FROM AlumnosPaqueteCarrera ORDER BY 1, 2, 3")
             Assert.Equal({"001 1 3 1", "001 1 4 3", "001 2 1 9", "002 1 1 4"}, guardados.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray)))
+
+            ' A copy that the server refuses (a capacity over its limit of 9) keeps the stored packages
+            servidor.Consultar("ALTER TABLE AlumnosPaqueteCarrera RENAME TO Anterior;
+                                CREATE TABLE AlumnosPaqueteCarrera (id INT IDENTITY(1,1) NOT NULL PRIMARY KEY, clave_carrera VARCHAR(3) NOT NULL,
+                                    clave_paquete SMALLINT NOT NULL, Total_Alumnos SMALLINT NOT NULL CHECK (Total_Alumnos < 10), nivel SMALLINT NOT NULL);
+                                INSERT INTO AlumnosPaqueteCarrera SELECT * FROM Anterior")
+            Elegir(forma.cbxCarreras, "001")
+            forma.tbxNivel.Text = "1"
+            forma.btnGenerar.PerformClick()
+            datos("5", "10")
+            forma.btnAgregarP.PerformClick()
+            forma.btnGenerar.PerformClick()
+            Assert.Equal("ERROR: Se produjo un error al guardar los paquetes. Por favor, inténtelo nuevamente.", dialogos.Mensajes.Last())
+            Assert.Equal(guardados.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray)),
+                         servidor.Consultar("SELECT clave_carrera, nivel, clave_paquete, Total_Alumnos FROM AlumnosPaqueteCarrera ORDER BY 1, 2, 3").Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray)))
         End Using
     End Sub
 
