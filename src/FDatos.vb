@@ -31,9 +31,11 @@ Public Class FDatos
     End Function
 
     Private Sub b_aceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_aceptar.Click
-        ' Emptiness is checked here because Validar_Numeros returns True for an empty string.
+        ' Emptiness is checked here because Validar_Numeros returns True for an empty string. The
+        ' values go into Short arguments, so a number above Short.MaxValue is refused as well.
         If tb_cupo.Text <> "" AndAlso tb_generacion.Text <> "" AndAlso tb_no_paquetes.Text <> "" Then
-            If Validar_Numeros(tb_cupo.Text) AndAlso Validar_Numeros(tb_generacion.Text) AndAlso Validar_Numeros(tb_no_paquetes.Text) Then
+            If Validar_Numeros(tb_cupo.Text) AndAlso Validar_Numeros(tb_generacion.Text) AndAlso Validar_Numeros(tb_no_paquetes.Text) AndAlso
+               Short.TryParse(tb_cupo.Text, Nothing) AndAlso Short.TryParse(tb_generacion.Text, Nothing) AndAlso Short.TryParse(tb_no_paquetes.Text, Nothing) Then
                 valida = True
                 Me.Close()
             Else

@@ -189,6 +189,10 @@ Public Class TrabajosTests
                                                      llenar(CType(f, FDatos), "")
                                                      CType(f, FDatos).b_aceptar.PerformClick()
                                                      Assert.True(f.Visible)
+                                                     ' Digits only, but above Short.MaxValue
+                                                     llenar(CType(f, FDatos), "99999")
+                                                     CType(f, FDatos).b_aceptar.PerformClick()
+                                                     Assert.True(f.Visible)
                                                      CType(f, FDatos).b_cancelar.PerformClick()
                                                  End Sub
             Assert.False(New FDatos().Inicia_Dlg_NumEquipos(New TableLayoutPanel(), paquetes, cupo, generacion, rest, edif1, edif2))
