@@ -728,8 +728,9 @@ Public Class FAsignarGrupos
     ' Regresa el numero de un paquete aleatorio para la carrera
     Private Function RegresaPaqueteAleatorio(carrera As String) As Short
 
-        ' Generador 
-        Dim Random1 As Random = New Random()
+        ' Generador: Static keeps one generator for every call, because new ones made in the same
+        ' clock tick share their seed and draw the same package.
+        Static Random1 As Random = New Random()
 
         '  Debido a que utilizaremos funciones Lambda, debemos evaluar la captura una sola vez
         Dim paquetesXCarrera As List(Of Paquete) = listaPaquetes.Where(Function(p) p.Carrera.Clave = carrera AndAlso p.Disponible()).Select(Function(p) p).ToList()
@@ -1140,8 +1141,11 @@ Public Class FAsignarGrupos
         panel_principal.Refresh()
         ' lv_anterior is the list of the last package placed; it goes from blue back to black once
         ' all packages are shown.
-        lv_anterior.ForeColor = Color.Black
-        lv_anterior.Refresh()
+        ' It is still Nothing when no student received a package in the first run.
+        If lv_anterior IsNot Nothing Then
+            lv_anterior.ForeColor = Color.Black
+            lv_anterior.Refresh()
+        End If
     End Function
 
     ' Inserta un alumno en un panel
@@ -1454,6 +1458,11 @@ Public Class FAsignarGrupos
 
     ' Termina el proceso con la información necesaria
     Private Sub TerminarProceso(correcto As Boolean, mensaje As String, Optional titulo As String = "")
+        ' The log is written first, because InicializarPantalla replaces listaErrores.
+        If listaErrores.Count > 0 Then
+            GuardarNota()
+        End If
+
         ' Si se hicieron las inscripciones completamente, mostramos mensaje de exito
         If correcto Then
             ' A completed stop, such as a cancel, resets the screen and clears the selections; an
@@ -1462,10 +1471,6 @@ Public Class FAsignarGrupos
             InicializarPantalla(True)
         Else
             ManejoError(mensaje)
-        End If
-
-        If listaErrores.Count > 0 Then
-            GuardarNota()
         End If
 
     End Sub
