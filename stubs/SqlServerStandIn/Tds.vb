@@ -16,7 +16,7 @@ Public Class Sesion
     Private ReadOnly motor As Motor
     ' Tabla del último "insert bulk", que recibe la siguiente carga masiva
     Private tablaMasiva As String
-    ' Transacción de TransactionScope que la sesión no ha confirmado ni revertido
+    ' Transacción (SqlTransaction) que la sesión no ha confirmado ni revertido
     Private transaccionAbierta As Boolean
 
     Public Sub New(cliente As TcpClient, motor As Motor)
