@@ -505,7 +505,7 @@ Public Class FAsignarGrupos
         End If
 
         ' Mostramos el número de Alumnos
-        Me.tbxAlumnos2.Text = CStr(DSDatos.Tables(0).Rows.Count)
+        Me.tbxAlumnos2.Text = CStr(DSDatos.Tables(TABLAS.ALUMNOS).Rows.Count)
 
         Return True
     End Function
@@ -585,7 +585,7 @@ Public Class FAsignarGrupos
 
     Private Function GeneraPaquetes() As Boolean
         ' Tomamos los datos del paquete para generar los paquetes
-        For Each paqueteAcutal As DataRow In DSDatos.Tables(1).Rows
+        For Each paqueteAcutal As DataRow In DSDatos.Tables(TABLAS.PAQUETES_CARRERA).Rows
             ' Agregamos el paquete a la lista de paquetes
             ' Y los insertamos en la base de datos
             Dim carreraActual As Carrera = New Carrera(CStr(paqueteAcutal("clave_carrera")),
@@ -606,7 +606,7 @@ Public Class FAsignarGrupos
 
         ' Only a missing table stops the run here. An empty student table passes, and the run ends
         ' with no students assigned.
-        If DSDatos.Tables(0) Is Nothing Then
+        If DSDatos.Tables(TABLAS.ALUMNOS) Is Nothing Then
             TerminarProceso(False, "No se pudo completar el proceso debido a que no existen alumnos a los cuales asignar un paquete.")
 
             Return False
@@ -627,7 +627,7 @@ Public Class FAsignarGrupos
         ' Students are taken in shuffled order, so the row order of the query does not decide who
         ' is processed first.
         For Each randomAlumno In listaRandomsAlumnos
-            Dim alumno As DataRow = DSDatos.Tables(0).Rows(CInt(randomAlumno))
+            Dim alumno As DataRow = DSDatos.Tables(TABLAS.ALUMNOS).Rows(CInt(randomAlumno))
 
             AsignarPaqueteAlumno(errores, alumno)
         Next
@@ -644,7 +644,7 @@ Public Class FAsignarGrupos
     ' Randomiza el orden en que se inscriben los alumnos
     Private Function RandomizarProcesamientoAlumnos() As List(Of Integer)
         ' Obtenemos la cantidad total de alumnos a procesar
-        Dim numeroTotalAlumnos As Integer = DSDatos.Tables(0).Rows.Count
+        Dim numeroTotalAlumnos As Integer = DSDatos.Tables(TABLAS.ALUMNOS).Rows.Count
 
         ' Iniciamos el objeto donde generamos los numeros pseudorandoms
         Dim Random1 As Random = New Random()
@@ -922,7 +922,7 @@ Public Class FAsignarGrupos
 
     ' Se genera una lista del total de materias que cursan todos los alumnos de una carrera
     Private Sub CreaListaMateriasCarrera(listaPaquetes As List(Of Paquete))
-        Dim tabla = DSDatos.Tables(2)
+        Dim tabla = DSDatos.Tables(TABLAS.PROFESOR_MATERIA_HORARIO)
         Dim grupos As Dictionary(Of String, Grupo) = New Dictionary(Of String, Grupo)()
 
         ' Recorremos los paquetes
