@@ -134,7 +134,6 @@ Public Class FGeneraPaquetes
     Private Sub BtnAgregarP_Click(sender As Object, e As EventArgs) Handles btnAgregarP.Click
         Dim clave As Short = 0
         Dim capacidad As Short = 0
-        Dim FDatosPaquete As New FDatosPaquete
 
         If CargarDatosPaquete(clave, capacidad) Then InsertarPaquete(clave, capacidad)
     End Sub
@@ -154,7 +153,6 @@ Public Class FGeneraPaquetes
         Dim row As DataGridViewRow
         Dim clave As Short
         Dim capacidad As Short
-        Dim FDatosPaquete As New FDatosPaquete
 
         row = DGVPaquetes.Rows(rowIndex)
         clave = row.Cells("clave").Value
@@ -266,22 +264,19 @@ Public Class FGeneraPaquetes
 
     ''' <summary>
     ''' Returns 1 when the capacities exceed the total, -1 when they fall short and 0 when they
-    ''' match (Cero is False, which converts to 0). Example: total 120 with capacities 40 + 40 + 30
-    ''' = 110 returns -1.
+    ''' match. Example: total 120 with capacities 40 + 40 + 30 = 110 returns -1.
     ''' </summary>
     Private Function ValidarCantidadAlumnos() As Short
         Dim Suma As Short
-        Dim Cero As Boolean
 
         ' The sum is assigned to a Short, so a total above 32767 overflows.
         Suma = listaPaquetes.Sum(Function(p) p.Capacidad)
-        Cero = False
         If totalAlumnos < Suma Then
             Return 1
         ElseIf totalAlumnos > Suma Then
             Return -1
         Else
-            Return Cero
+            Return 0
         End If
     End Function
 
