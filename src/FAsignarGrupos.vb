@@ -627,7 +627,7 @@ Public Class FAsignarGrupos
         ' Students are taken in shuffled order, so the row order of the query does not decide who
         ' is processed first.
         For Each randomAlumno In listaRandomsAlumnos
-            Dim alumno As DataRow = DSDatos.Tables(TABLAS.ALUMNOS).Rows(CInt(randomAlumno))
+            Dim alumno As DataRow = DSDatos.Tables(TABLAS.ALUMNOS).Rows(randomAlumno)
 
             AsignarPaqueteAlumno(errores, alumno)
         Next
@@ -733,7 +733,7 @@ Public Class FAsignarGrupos
         Static Random1 As Random = New Random()
 
         '  Debido a que utilizaremos funciones Lambda, debemos evaluar la captura una sola vez
-        Dim paquetesXCarrera As List(Of Paquete) = listaPaquetes.Where(Function(p) p.Carrera.Clave = carrera AndAlso p.Disponible()).Select(Function(p) p).ToList()
+        Dim paquetesXCarrera As List(Of Paquete) = listaPaquetes.Where(Function(p) p.Carrera.Clave = carrera AndAlso p.Disponible()).ToList()
 
         ' Evaluamos si existen paquetes
         If paquetesXCarrera.Count = 0 Then
@@ -958,7 +958,7 @@ Public Class FAsignarGrupos
                                                         ' row seen for that subject and group. Later rows
                                                         ' with the same key reuse the cached object, and
                                                         ' their values are not read.
-                                                        grupoActual = New Grupo(CStr(clave), CShort(CInt(filaGrupo("capacidad"))), CShort(CInt(filaGrupo("inscritos"))))
+                                                        grupoActual = New Grupo(CStr(clave), CShort(filaGrupo("capacidad")), CShort(filaGrupo("inscritos")))
                                                         grupos.Add(grupoKey, grupoActual)
                                                     End If
 
@@ -976,7 +976,7 @@ Public Class FAsignarGrupos
                                            paquete As Paquete) As Boolean
         ' Filtramos a los alumnos del paquete que estamos procesando
         Dim listaAlumnosPaquete As List(Of Alumno) = listaAlumnos.Where(Function(a) a.Carrera.Clave = paquete.Carrera.Clave AndAlso
-                                                                             a.Paquete = paquete.Clave).Select(Function(a) a).ToList()
+                                                                             a.Paquete = paquete.Clave).ToList()
         Dim errores As Boolean = False
 
         ' Bucle para todas las materias
@@ -1047,14 +1047,14 @@ Public Class FAsignarGrupos
             ' Si existe una clave para el laboratorio, muéstra los grupos de turnos del laboratorio que no están usados
             If grupoLaboratorio > 0 Then
 
-                Dim laboratorios As Object = detallesLaboratorios(grupoLaboratorio)
+                Dim laboratorios As List(Of Integer) = detallesLaboratorios(grupoLaboratorio)
 
                 ' For a lab subject, this collects the group keys the student already holds in the
                 ' labs of the same theory subject. The next filter drops groups with those keys.
                 ' Example: theory 100 has labs 101 and 102, and the student holds 101 in group 2,
                 ' so group 2 is removed from the choices for 102.
-                Dim materiasAlumno As Object = (From m In alumno.LMaterias
-                                      Where laboratorios.contains(m.Clave)).Select(Function(m) m.LGrupos(0).Clave).ToList()
+                Dim materiasAlumno As List(Of String) = (From m In alumno.LMaterias
+                                      Where laboratorios.Contains(m.Clave)).Select(Function(m) m.LGrupos(0).Clave).ToList()
 
                 gruposDisponibles = gruposDisponibles.Where(Function(g) Not materiasAlumno.Contains(g.Clave))
             End If
@@ -1157,7 +1157,7 @@ Public Class FAsignarGrupos
                                             ByVal primera_vuelta_completa As Boolean,
                                             ByVal paquete As Paquete)
         Dim listaAlumnosPaquete As List(Of Alumno) = listaAlumnos.Where(Function(a) a.Carrera.Clave = paquete.Carrera.Clave AndAlso
-                                                                             a.Paquete = paquete.Clave).Select(Function(a) a).ToList()
+                                                                             a.Paquete = paquete.Clave).ToList()
 
 
         ' Creamos los paneles donde se van a inscribir los alumnos
