@@ -57,7 +57,7 @@ Public Class FAsignarGrupos
 
 #Region "Eventos"
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FAsignarGrupos_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' This relies on the combos filled in the constructor, because selecting index 0 on an
         ' empty combo throws.
         InicializarPantalla(True)

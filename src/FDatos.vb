@@ -1,6 +1,6 @@
 Public Class FDatos
     Private valida As Boolean = False
-    Private Sub F_Cupo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FDatos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
 
@@ -75,7 +75,7 @@ Public Class FDatos
     ''' Focus is set on Shown rather than Load because a control cannot take focus before the form
     ''' is visible.
     ''' </summary>
-    Private Sub FNumEquipos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FDatos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         tb_cupo.Focus()
         tb_cupo.Select()
     End Sub
