@@ -11,16 +11,7 @@ Module ConsultasSQL
     ''' and reach the caller.
     ''' </summary>
     Friend Sub ConsultaDatos(ByRef consulta As DataTable, txt_consulta As String)
-
-        Using cnx As SqlConnection = New SqlConnection(sqlConexion)
-            Dim cmd As SqlCommand = New SqlCommand(txt_consulta, cnx)
-            cnx.Open()
-            Dim MyAD As SqlDataAdapter = New SqlDataAdapter(cmd)
-            MyAD.Fill(consulta)
-            cnx.Close()
-            MyAD.Dispose()
-        End Using
-
+        ConsultaDatos(consulta, txt_consulta, New SqlParameter() {})
     End Sub
 
     ''' <summary>
